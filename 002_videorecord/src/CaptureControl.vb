@@ -36,7 +36,7 @@ Module CaptureControl
 
   Private watcher As FileSystemWatcher
 
-  Public garlatorRegFolder As String = "HKEY_CURRENT_USER\Software\VB and VBA Program Settings\VideiLive\Settings"
+  Public Const garlatorRegFolder As String = "HKEY_CURRENT_USER\Software\VB and VBA Program Settings\VideiLive\Settings"
   Public dallazaRegFolder As String = "HKEY_CURRENT_USER\Software\VB and VBA Program Settings\Dallaza\Wheel"
 
   Public timeStartedCapture As Long = 0 'Time at the begining of the recording of a video part (ms).
@@ -317,9 +317,9 @@ Module CaptureControl
     correspondance.Add("video", New String() {"180k", "396k", "752k"})
     correspondance.Add("audio", New String() {"32k", "64k", "128k"})
 
-    ' sp_quality selects 0 to 2 from the tables; 2 gives 752k video and 128k audio. A negative
-    ' value falls back to 1.
-    If index < 0 Or index > correspondance(type).Length Then index = 1
+    ' sp_quality selects 0 to 2 from the tables; 2 gives 752k video and 128k audio. A value
+    ' outside 0 to 2 falls back to 1.
+    If index < 0 Or index > correspondance(type).Length - 1 Then index = 1
     Return correspondance(type)(index)
   End Function
 

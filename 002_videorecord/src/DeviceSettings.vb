@@ -175,6 +175,14 @@ Public Class DeviceSettings
         CaptureControl.setVolumeMicro(slideVolume.Value)
     End Sub
 
+    ''' <summary>
+    ''' Sets CaptureControl.videoResolution from the "WxH" item selected in the size list.
+    ''' </summary>
+    Public Sub getSelectionedResolution()
+        Dim size() As String = resolutionSelectForm.SelectedItem.ToString.Split("x")
+        CaptureControl.videoResolution = New Size(Convert.ToInt32(size(0)), Convert.ToInt32(size(1)))
+    End Sub
+
     Public Sub setResolutionChoices(maxRes As System.Drawing.Size)
         resolutionSelectForm.SelectedIndex = My.Settings.videoResolution
     End Sub

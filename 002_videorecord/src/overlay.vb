@@ -46,6 +46,12 @@ Public Class Overlay
 		End If
 	End Sub
 
+	Private Sub Overlay_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+		' The offset from the grab point to the overlay's corner keeps the overlay under the mouse
+		' while it is dragged.
+		mouse_offset = New Point(-e.X, -e.Y)
+	End Sub
+
 	Private Sub ButtonParametres_Click(ByVal sender As Object, ByVal e As EventArgs)
 		Call CaptureControl.showParams()
 	End Sub
