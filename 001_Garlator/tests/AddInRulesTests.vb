@@ -40,36 +40,53 @@ Public Class AddInRulesTests
         host.Controls().First(Function(c) c.Name = name).PerformClick()
     End Sub
 
+    ''' <summary>
+    ''' Opens the engine's about window from the ribbon and, while the worker is held at the engine's
+    ''' modality event with the given value, clicks btnGlobal; returns what was printed.
+    ''' </summary>
+    Private Function ClickWhileWorkerHeld(modality As Boolean, ByRef modalityIsOn As Boolean) As String
+        Dim held As New ManualResetEventSlim, release As New ManualResetEventSlim
+        Dim hold As garlatorDLL.PPTAddin.modalityEventHandler = Sub(value)
+                                                                     If value = modality Then held.Set() : release.Wait(5000)
+                                                                 End Sub
+        AddHandler ThisAddIn.garlator.modality, hold
+        Try
+            Dim seen As Boolean
+            Dim text = Printed(Sub()
+                                   Click("btnLicenses")
+                                   Assert.That(held.Wait(5000), Iz.True)
+                                   seen = ThisAddIn.modalityIsOn
+                                   Click("btnGlobal")
+                                   release.Set()
+                               End Sub)
+            modalityIsOn = seen
+            Return text
+        Finally
+            RemoveHandler ThisAddIn.garlator.modality, hold
+        End Try
+    End Function
+
     <Test>
-    Public Sub ClicksAreIgnoredWhileModalityIsOn()
+    Public Sub ClicksAreIgnoredWhileTheEnginesWindowIsOpen()
+        Dim modalityIsOn As Boolean
+        Assert.That(ClickWhileWorkerHeld(True, modalityIsOn), Does.Contain("ShowAbout").And.Not.Contain("ImportGlobalMedia"))
+        Assert.That(modalityIsOn, Iz.True, "the engine's modality event sets the flag")
+        Assert.That(ThisAddIn.modalityIsOn, Iz.False)
+        ' With no worker running, only the flag stops the click.
         ThisAddIn.modalityIsOn = True
         Try
             Assert.That(Printed(Sub() Click("btnGlobal")), Iz.Empty)
         Finally
             ThisAddIn.modalityIsOn = False
         End Try
-        Assert.That(Printed(Sub() Click("btnGlobal")), Does.Contain("ImportGlobalMedia"))
     End Sub
 
     <Test>
     Public Sub AClickWhileTheWorkerRunsIsDropped()
-        Dim blocked As New ManualResetEventSlim, release As New ManualResetEventSlim
-        ' Holds the worker after the engine's window has closed, so modality is off again.
-        Dim hold As garlatorDLL.PPTAddin.modalityEventHandler = Sub(value)
-                                                                     If Not value Then blocked.Set() : release.Wait(5000)
-                                                                 End Sub
-        AddHandler ThisAddIn.garlator.modality, hold
-        Try
-            Dim text = Printed(Sub()
-                                   Click("btnLicenses")
-                                   Assert.That(blocked.Wait(5000), Iz.True)
-                                   Click("btnGlobal")
-                                   release.Set()
-                               End Sub)
-            Assert.That(text, Does.Contain("ShowAbout").And.Not.Contain("ImportGlobalMedia"))
-        Finally
-            RemoveHandler ThisAddIn.garlator.modality, hold
-        End Try
+        Dim modalityIsOn As Boolean
+        Assert.That(ClickWhileWorkerHeld(False, modalityIsOn), Does.Contain("ShowAbout").And.Not.Contain("ImportGlobalMedia"))
+        Assert.That(modalityIsOn, Iz.False)
+        Assert.That(Printed(Sub() Click("btnGlobal")), Does.Contain("ImportGlobalMedia"), "the next click runs")
     End Sub
 
     <Test>
