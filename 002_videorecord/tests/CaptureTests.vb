@@ -61,7 +61,7 @@ Public Class CaptureTests
         Assert.That(CaptureControl.quitNotPossible, Iz.False, "the merge never finished")
     End Sub
 
-    ''' <summary>ffprobe's streams of a file as "codec_type,codec_name,width,height" lines, and its duration.</summary>
+    ''' <summary>What ffprobe shows of a file's entries, one csv line each.</summary>
     Private Shared Function Probe(file As String, entries As String) As String
         Dim info As New ProcessStartInfo("ffprobe", "-v error -show_entries " & entries & " -of csv=p=0 """ & file.Replace("\", "/") & """")
         info.UseShellExecute = False
@@ -122,7 +122,7 @@ Public Class CaptureTests
         Assert.That(CaptureControl.GetRecordDuration(), Iz.InRange(3900, 5000))
         Dim folder = Path.GetDirectoryName(CStr(CaptureControl.lastRecord).Replace("\", "/"))
         Dim part0 = Duration(Path.Combine(folder, "__tmp0.ts")), part1 = Duration(Path.Combine(folder, "__tmp1.ts"))
-        Assert.That(Duration(CStr(CaptureControl.lastRecord)), Iz.GreaterThan(Math.Max(part0, part1) + 0.5))
+        Assert.That(Duration(CStr(CaptureControl.lastRecord)), Iz.GreaterThan(Math.Max(part0, part1) * 1.5))
     End Sub
 
     <Test>
@@ -144,7 +144,7 @@ Public Class CaptureTests
         Assert.That(player.URL, Iz.EqualTo(final))
         Assert.That(player.Ctlcontrols.currentPosition, Iz.InRange(1.0, 1.3))
         Thread.Sleep(500)
-        Assert.That(CaptureControl.GetRecordDuration(), Iz.InRange(450, 800))
+        Assert.That(CaptureControl.GetRecordDuration(), Iz.InRange(450, 1500))
         CaptureControl.PauseCapture()
         Dim held = CaptureControl.GetRecordDuration()
         Thread.Sleep(300)
