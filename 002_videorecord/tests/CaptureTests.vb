@@ -52,12 +52,24 @@ Public Class CaptureTests
         Return CStr(CaptureControl.lastRecord)
     End Function
 
-    Private Shared Sub WaitForMerge()
+    ''' <summary>Waits, up to 20 s, until the condition holds; the caller then asserts it.</summary>
+    Private Shared Sub WaitUntil(condition As Func(Of Boolean))
         Dim clock = Stopwatch.StartNew()
-        While CaptureControl.quitNotPossible AndAlso clock.ElapsedMilliseconds < 20000
+        While Not condition() AndAlso clock.ElapsedMilliseconds < 20000
             Application.DoEvents()
             Thread.Sleep(50)
         End While
+    End Sub
+
+    ''' <summary>The log as it stands, read while the program's threads may be writing it.</summary>
+    Private Shared Function ReadLog() As String
+        Using reader As New StreamReader(New FileStream(LogFile, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+            Return reader.ReadToEnd()
+        End Using
+    End Function
+
+    Private Shared Sub WaitForMerge()
+        WaitUntil(Function() Not CaptureControl.quitNotPossible)
         Assert.That(CaptureControl.quitNotPossible, Iz.False, "the merge never finished")
     End Sub
 
@@ -122,6 +134,8 @@ Public Class CaptureTests
         Assert.That(CaptureControl.GetRecordDuration(), Iz.InRange(3900, 5000))
         Dim folder = Path.GetDirectoryName(CStr(CaptureControl.lastRecord).Replace("\", "/"))
         Dim part0 = Duration(Path.Combine(folder, "__tmp0.ts")), part1 = Duration(Path.Combine(folder, "__tmp1.ts"))
+        ' The join's ffmpeg runs on after the merge clears the busy flag.
+        WaitUntil(Function() Duration(CStr(CaptureControl.lastRecord)) > Math.Max(part0, part1) * 1.5)
         Assert.That(Duration(CStr(CaptureControl.lastRecord)), Iz.GreaterThan(Math.Max(part0, part1) * 1.5))
     End Sub
 
@@ -208,7 +222,7 @@ Public Class CaptureTests
 
     <Test>
     Public Sub LogGoesToTheConfiguredFolderElseBesideIt()
-        Assert.That(File.ReadAllText(LogFile), Does.Contain("[videorecord] CaptureControl.Init"))
+        Assert.That(ReadLog(), Does.Contain("[videorecord] CaptureControl.Init"))
         Dim bare = Path.Combine(Home, "bare") & Path.DirectorySeparatorChar
         Directory.CreateDirectory(bare)
         Interaction.SaveSetting("VideiLive", "Settings", "sp_myDocumentsFolder", bare)
@@ -224,11 +238,16 @@ Public Class CaptureTests
         CaptureControl.userWantsVideo = False
         CaptureControl.StartCapture()
         Thread.Sleep(1500)
+        Dim log = ReadLog()
         CaptureControl.StopCapture()
         CaptureControl.RequestQuit()
-        Dim log = File.ReadAllText(LogFile)
         WaitForMerge()
-        Dim after = File.ReadAllText(LogFile).Substring(log.Length)
+        ' CanQuit clears the busy flag before it runs the deferred quit.
+        Dim after = ""
+        WaitUntil(Function()
+                      after = ReadLog().Substring(log.Length)
+                      Return after.Contains("Connector.Dispose")
+                  End Function)
         Assert.That(after.IndexOf("mergeRecords: single file"), Iz.GreaterThanOrEqualTo(0))
         Assert.That(after.IndexOf("Connector.Dispose"), Iz.GreaterThan(after.IndexOf("mergeRecords: single file")))
     End Sub
