@@ -135,8 +135,12 @@ Public Class CaptureTests
         Dim folder = Path.GetDirectoryName(CStr(CaptureControl.lastRecord).Replace("\", "/"))
         Dim part0 = Duration(Path.Combine(folder, "__tmp0.ts")), part1 = Duration(Path.Combine(folder, "__tmp1.ts"))
         ' The join's ffmpeg runs on after the merge clears the busy flag.
-        WaitUntil(Function() Duration(CStr(CaptureControl.lastRecord)) > Math.Max(part0, part1) * 1.5)
-        Assert.That(Duration(CStr(CaptureControl.lastRecord)), Iz.GreaterThan(Math.Max(part0, part1) * 1.5))
+        Dim atLeast = Math.Max(part0, part1) * 1.5, joined As Double
+        WaitUntil(Function()
+                      joined = Duration(CStr(CaptureControl.lastRecord))
+                      Return joined > atLeast
+                  End Function)
+        Assert.That(joined, Iz.GreaterThan(atLeast))
     End Sub
 
     <Test>
