@@ -86,7 +86,7 @@ Module CaptureControl
   End Function
 
   <DllImport("user32.dll", SetLastError:=True)>
-  Private Function SetForegroundWindow(ByVal hwnd As IntPtr) As Long
+  Private Function SetForegroundWindow(ByVal hwnd As IntPtr) As Integer
   End Function
 
   Private Declare Auto Function IsIconic Lib "user32.dll" (ByVal hwnd As IntPtr) As Boolean
@@ -287,7 +287,7 @@ Module CaptureControl
         ' The frame is renamed before display so the PictureBox reads "old" while ffmpeg rewrites
         ' "output".
         Rename(localFolder & "\VideoRecord\tmp\output." & tmpImgFormat, localFolder & "\VideoRecord\tmp\old." & tmpImgFormat)
-        overlayWindow.previewPictureBoxForm.ImageLocation = localFolder & "\VideoRecord\tmp\old." & tmpImgFormat
+        overlayWindow.Invoke(Sub() overlayWindow.previewPictureBoxForm.ImageLocation = localFolder & "\VideoRecord\tmp\old." & tmpImgFormat)
       End If
 
     Catch ex As Exception
@@ -385,7 +385,7 @@ Module CaptureControl
         proc.StartInfo.Arguments &= " -g 30 -update 1 -r 5 " & Chr(34) & localFolder & "\VideoRecord\tmp\output." & tmpImgFormat & Chr(34) & " "
 
         'Use the native FPS of the camera (no option for now)
-        proc.StartInfo.Arguments &= " -c:v libx264 -pix_fmt yuv420p -b:v " & videoBitrate & " "
+        proc.StartInfo.Arguments &= " -c:v libx264 -pix_fmt yuv420p -b:v " & videoBitrate & " -b:a " & audioBitrate & " "
 
         settingsWindow.getSelectionedResolution()
 
@@ -394,7 +394,9 @@ Module CaptureControl
 
       proc.StartInfo.Arguments &= " " & Chr(34) & localFolder & "\VideoRecord\" & videoName & "-part" & Convert.ToString(videoPart) & extension & Chr(34)
 
-      AddHandler proc.Exited, AddressOf postProcessPart
+      ' The part number is taken now: ffmpeg may exit after a pause has already advanced videoPart.
+      Dim part As Integer = videoPart
+      AddHandler proc.Exited, Sub() postProcessPart(part)
 
       proc.Start()
       overlayWindow.previewPictureBoxForm.Show()
@@ -599,7 +601,7 @@ Module CaptureControl
       If Not stopped And proc IsNot Nothing Then
         ' mergeRecords is attached before "q" is sent so the Exited event cannot fire unseen. It
         ' runs after postProcessPart, which was attached in LaunchFFmpeg, so the last part's .ts
-        ' conversion has already been started when the merge begins waiting for it.
+        ' conversion has already finished when the merge begins waiting for it.
         If Not paused Then AddHandler proc.Exited, AddressOf mergeRecords
         quitFFmpeg()
 
@@ -724,7 +726,7 @@ Module CaptureControl
       result = 100
     End If
 
-    outputPictureBox.Image = outputImg
+    outputPictureBox.Invoke(Sub() outputPictureBox.Image = outputImg)
 
     Return Nothing
   End Function
@@ -971,7 +973,7 @@ Module CaptureControl
     CanQuit()
   End Sub
 
-  Private Sub postProcessPart(sender As Object, e As EventArgs)
+  Private Sub postProcessPart(part As Integer)
     Try
       add2LogFile("videorecord", "postProcessPart ...")
       Dim transcoder As Process = New Process
@@ -982,17 +984,21 @@ Module CaptureControl
       transcoder.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
       transcoder.EnableRaisingEvents = True
 
-      Console.WriteLine(">" & localFolder & "\VideoRecord\" & videoName & "-part" & Convert.ToString(videoPart) & extension)
+      Console.WriteLine(">" & localFolder & "\VideoRecord\" & videoName & "-part" & Convert.ToString(part) & extension)
 
-      If File.Exists(localFolder & "\VideoRecord\" & videoName & "-part" & Convert.ToString(videoPart) & extension) Then
+      If File.Exists(localFolder & "\VideoRecord\" & videoName & "-part" & Convert.ToString(part) & extension) Then
 
         ' Remuxes the finished part to MPEG-TS without re-encoding. h264_mp4toannexb rewrites
         ' H.264 into the Annex B form TS requires. Runs on the process's Exited event, once per
         ' part.
-        transcoder.StartInfo.Arguments = "-y -i " & Chr(34) & localFolder & "\VideoRecord\" & videoName & "-part" & Convert.ToString(videoPart) & extension & Chr(34) & " " &
+        transcoder.StartInfo.Arguments = "-y -i " & Chr(34) & localFolder & "\VideoRecord\" & videoName & "-part" & Convert.ToString(part) & extension & Chr(34) & " " &
                 "-c copy -bsf:v h264_mp4toannexb " &
-                " -f mpegts " & Chr(34) & localFolder & "\VideoRecord\__tmp" & Convert.ToString(videoPart) & ".ts" & Chr(34)
+                " -f mpegts " & Chr(34) & localFolder & "\VideoRecord\__tmp" & Convert.ToString(part) & ".ts.part" & Chr(34)
         transcoder.Start()
+        ' The merge joins each __tmp file as soon as it exists, so the part takes that name only
+        ' once it is whole.
+        transcoder.WaitForExit()
+        File.Move(localFolder & "\VideoRecord\__tmp" & Convert.ToString(part) & ".ts.part", localFolder & "\VideoRecord\__tmp" & Convert.ToString(part) & ".ts")
         add2LogFile("videorecord", "postProcessPart DONE")
       Else
         Console.WriteLine("Doesn't exist")
@@ -1013,8 +1019,8 @@ Module CaptureControl
 
   Public Sub Quit()
     add2LogFile("videorecord", "Quit", (captureDevice IsNot Nothing))
-    ' ffmpeg is told to stop only when a capture device was created.
-    If captureDevice IsNot Nothing Then
+    ' ffmpeg is told to stop whenever one was started, with or without a capture device.
+    If proc IsNot Nothing Then
       quitFFmpeg()
     End If
     comConnector.Dispose()

@@ -34,10 +34,10 @@ Public Class Connector
     Private Sub SendKeyCommand(Key As Integer, Optional CallbackHwnd As Integer = 0)
         modDebug.add2LogFile("videorecord", "Connector.SendKeyCommand", Key, CInt(overlayHwnd))
         If overlayHwnd <> IntPtr.Zero Then
-            ' Key up (257) is posted before key down (256), and codes are offset by 65280, so 73
+            ' Key down (256) is posted before key up (257), and codes are offset by 65280, so 73
             ' arrives as 65353.
-            Main.PostMessage(overlayHwnd, 257, Key + 65280, CallbackHwnd)
             Main.PostMessage(overlayHwnd, 256, Key + 65280, CallbackHwnd)
+            Main.PostMessage(overlayHwnd, 257, Key + 65280, CallbackHwnd)
         End If
     End Sub
 

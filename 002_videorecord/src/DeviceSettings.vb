@@ -48,10 +48,6 @@ Public Class DeviceSettings
             For Each res In resList
                 resolutionSelectForm.Items.Add(res)
             Next
-            ' The first resolution is added a second time, so the list holds resList.Count + 1
-            ' items, and the range check below counts that extra entry. An empty resList throws
-            ' here and ends in the Catch, leaving the list empty.
-            Me.resolutionSelectForm.Items.Add(resList(0))
             resList.Capacity = resList.Count
             If My.Settings.videoResolution >= 0 And My.Settings.videoResolution < resolutionSelectForm.Items.Count Then
                 resolutionSelectForm.SelectedIndex = My.Settings.videoResolution

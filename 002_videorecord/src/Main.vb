@@ -26,13 +26,13 @@ Module Main
 
 
 	''' <summary>
-	''' Posts key-up, then key-down, with the same key and param. A zero handle is skipped. After
+	''' Posts key-down, then key-up, with the same key and param. A zero handle is skipped. After
 	''' posting, the calling thread blocks for 200 ms.
 	''' </summary>
 	Public Sub SendMessageToApp(ByVal hWnd As IntPtr, ByVal Key As Integer, ByVal param As Long)
 		If hWnd <> 0 Then
-			PostMessage(hWnd, WM_KEYUP, Key, param)
 			PostMessage(hWnd, WM_KEYDOWN, Key, param)
+			PostMessage(hWnd, WM_KEYUP, Key, param)
 			Thread.Sleep(200)
 		End If
 	End Sub

@@ -95,9 +95,21 @@ Public Class CaptureTests
         Return seconds
     End Function
 
-    Private Shared Function Overlay() As Overlay
-        Return CType(GetType(CaptureControl).GetField("overlayWindow", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Overlay)
+    ''' <summary>One of CaptureControl's private fields.</summary>
+    Private Shared Function Field(name As String) As FieldInfo
+        Return GetType(CaptureControl).GetField(name, BindingFlags.NonPublic Or BindingFlags.Static)
     End Function
+
+    Private Shared Function Overlay() As Overlay
+        Return CType(Field("overlayWindow").GetValue(Nothing), Overlay)
+    End Function
+
+    ''' <summary>Sends a signal (STOP, CONT) to a process, as a busy machine would hold it.</summary>
+    Private Shared Sub Signal(target As Process, name As String)
+        Dim info As New ProcessStartInfo("kill", "-" & name & " " & target.Id)
+        info.UseShellExecute = False
+        Process.Start(info).WaitForExit()
+    End Sub
 
     <Test>
     Public Sub VideoRecordingEndsAsPlayableMp4AtTheChosenSize()
@@ -123,7 +135,11 @@ Public Class CaptureTests
         CaptureControl.userWantsVideo = False
         CaptureControl.StartCapture()
         Thread.Sleep(2000)
+        ' The first part's ffmpeg is held until the pause has returned, so it exits late.
+        Dim firstPart = CType(Field("proc").GetValue(Nothing), Process)
+        Signal(firstPart, "STOP")
         CaptureControl.PauseCapture()
+        Signal(firstPart, "CONT")
         Dim atPause = CaptureControl.comConnector.RecordPosition()
         Thread.Sleep(1000)
         Assert.That(CaptureControl.GetRecordDuration(), Iz.EqualTo(atPause), "the pause is not counted")
@@ -134,6 +150,7 @@ Public Class CaptureTests
         Assert.That(CaptureControl.GetRecordDuration(), Iz.InRange(3900, 5000))
         Dim folder = Path.GetDirectoryName(CStr(CaptureControl.lastRecord).Replace("\", "/"))
         Dim part0 = Duration(Path.Combine(folder, "__tmp0.ts")), part1 = Duration(Path.Combine(folder, "__tmp1.ts"))
+        Assert.That(part0, Iz.GreaterThan(0), "the first part was never remuxed")
         ' The join's ffmpeg runs on after the merge clears the busy flag.
         Dim atLeast = Math.Max(part0, part1) * 1.5, joined As Double
         WaitUntil(Function()
@@ -212,7 +229,7 @@ Public Class CaptureTests
 
     <Test>
     Public Sub SettingsOkSavesTheChoicesAndTheRegistryFlags()
-        Dim dialog = CType(GetType(CaptureControl).GetField("settingsWindow", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), DeviceSettings)
+        Dim dialog = CType(Field("settingsWindow").GetValue(Nothing), DeviceSettings)
         dialog.countdownBeforeRecordForm.Checked = False
         dialog.showInStudioModeForm.Checked = True
         dialog.saveVideoForm.Checked = False
@@ -254,5 +271,23 @@ Public Class CaptureTests
                   End Function)
         Assert.That(after.IndexOf("mergeRecords: single file"), Iz.GreaterThanOrEqualTo(0))
         Assert.That(after.IndexOf("Connector.Dispose"), Iz.GreaterThan(after.IndexOf("mergeRecords: single file")))
+    End Sub
+
+    <Test>
+    Public Sub QuitWhileRecordingWithoutCameraStopsFFmpeg()
+        ' The saved camera index is past the list, as when the camera was unplugged, and no capture
+        ' device was made.
+        CaptureControl.videoDeviceId = 1
+        Field("captureDevice").SetValue(Nothing, Nothing)
+        CaptureControl.StartCapture()
+        Thread.Sleep(1000)
+        Dim ffmpeg = CType(Field("proc").GetValue(Nothing), Process)
+        CaptureControl.RequestQuit()
+        Dim exited = ffmpeg.WaitForExit(20000)
+        If Not exited Then ffmpeg.StandardInput.WriteLine("q") ' so that no recording is left running
+        ' The camera and no chosen extension again, as the next start of the program has them.
+        CaptureControl.videoDeviceId = 0
+        Field("extension").SetValue(Nothing, Nothing)
+        Assert.That(exited, Iz.True, "ffmpeg was never told to stop")
     End Sub
 End Class
