@@ -991,14 +991,15 @@ Module CaptureControl
         ' Remuxes the finished part to MPEG-TS without re-encoding. h264_mp4toannexb rewrites
         ' H.264 into the Annex B form TS requires. Runs on the process's Exited event, once per
         ' part.
+        Dim tsFile As String = localFolder & "\VideoRecord\__tmp" & Convert.ToString(part) & ".ts"
         transcoder.StartInfo.Arguments = "-y -i " & Chr(34) & localFolder & "\VideoRecord\" & videoName & "-part" & Convert.ToString(part) & extension & Chr(34) & " " &
                 "-c copy -bsf:v h264_mp4toannexb " &
-                " -f mpegts " & Chr(34) & localFolder & "\VideoRecord\__tmp" & Convert.ToString(part) & ".ts.part" & Chr(34)
+                " -f mpegts " & Chr(34) & tsFile & ".part" & Chr(34)
         transcoder.Start()
         ' The merge joins each __tmp file as soon as it exists, so the part takes that name only
         ' once it is whole.
         transcoder.WaitForExit()
-        File.Move(localFolder & "\VideoRecord\__tmp" & Convert.ToString(part) & ".ts.part", localFolder & "\VideoRecord\__tmp" & Convert.ToString(part) & ".ts")
+        File.Move(tsFile & ".part", tsFile)
         add2LogFile("videorecord", "postProcessPart DONE")
       Else
         Console.WriteLine("Doesn't exist")
