@@ -34,10 +34,10 @@ Public Class Connector
     Private Sub SendKeyCommand(Key As Integer, Optional CallbackHwnd As Integer = 0)
         modDebug.add2LogFile("videorecord", "Connector.SendKeyCommand", Key, CInt(overlayHwnd))
         If overlayHwnd <> IntPtr.Zero Then
-            ' Key down (256) is posted before key up (257), and codes are offset by 65280, so 73
-            ' arrives as 65353.
-            Main.PostMessage(overlayHwnd, 256, Key + 65280, CallbackHwnd)
-            Main.PostMessage(overlayHwnd, 257, Key + 65280, CallbackHwnd)
+            ' Key down is posted before key up, and codes are offset by 65280, so 73 arrives as
+            ' 65353.
+            Main.PostMessage(overlayHwnd, Main.WM_KEYDOWN, Key + 65280, CallbackHwnd)
+            Main.PostMessage(overlayHwnd, Main.WM_KEYUP, Key + 65280, CallbackHwnd)
         End If
     End Sub
 
@@ -57,15 +57,15 @@ Public Class Connector
     Public Sub StartRecord(ByVal CallbackHWnd As Integer) Implements IConnector.StartRecord
         If overlayHwnd <> IntPtr.Zero Then
             SendKeyCommand(82, CallbackHWnd)
-            ' -1 with flags 3 keeps the overlay topmost without moving or resizing it.
-            Main.SetWindowPos(overlayHwnd, -1, 0, 0, 0, 0, 3)
+            ' Keeps the overlay topmost without moving or resizing it.
+            Main.SetWindowPos(overlayHwnd, Main.HWND_TOPMOST, 0, 0, 0, 0, Main.TOPMOST_FLAGS)
         End If
     End Sub
 
     Public Sub Pause() Implements IConnector.Pause
         If overlayHwnd <> IntPtr.Zero Then
             SendKeyCommand(80)
-            Main.SetWindowPos(overlayHwnd, -1, 0, 0, 0, 0, 3)
+            Main.SetWindowPos(overlayHwnd, Main.HWND_TOPMOST, 0, 0, 0, 0, Main.TOPMOST_FLAGS)
         End If
     End Sub
 

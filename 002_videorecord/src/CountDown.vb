@@ -1,7 +1,7 @@
 Public Class CountDown
 
     Private Sub CountDown_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        Call Main.SetWindowPos(Me.Handle, -1, 0, 0, 0, 0, 3)
+        Call Main.SetWindowPos(Me.Handle, Main.HWND_TOPMOST, 0, 0, 0, 0, Main.TOPMOST_FLAGS)
         Me.Text = StringManager.getString("CountDownTitle")
 
     End Sub
@@ -10,7 +10,7 @@ Public Class CountDown
     ''' Each tick shows the current value and then decrements it: from 3, ticks show 3, 2, 1, 0,
     ''' capture starts on the fourth, and the fifth sees -1 and closes.
     ''' </summary>
-    Private Sub Timer1_Tick_1(sender As System.Object, e As System.EventArgs) Handles Timer1.Tick
+    Private Sub Timer1_Tick(sender As System.Object, e As System.EventArgs) Handles Timer1.Tick
         If CaptureControl.time = -1 Then
             Timer1.Stop()
             Me.Close()

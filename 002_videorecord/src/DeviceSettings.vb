@@ -70,9 +70,9 @@ Public Class DeviceSettings
     Private Sub DeviceSettings_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' Kept so that Cancel can restore the video choice that CheckedChanged changes live.
         previousUserWantsVideo = CaptureControl.userWantsVideo
-        ' -1 places the dialog topmost. Flags &H2 and &H1 keep its current position and size, so
-        ' the zero coordinates are ignored.
-        Main.SetWindowPos(Me.Handle, -1, 0, 0, 0, 0, &H2 Or &H1)
+        ' Places the dialog topmost. The flags keep its current position and size, so the zero
+        ' coordinates are ignored.
+        Main.SetWindowPos(Me.Handle, Main.HWND_TOPMOST, 0, 0, 0, 0, Main.TOPMOST_FLAGS)
         Me.videoDeviceList.DataSource = CaptureControl.getDeviceList("video")
         If CaptureControl.isVideoPresent Then
             Me.videoDeviceList.SelectedIndex = My.Settings.videoDeviceId
@@ -167,7 +167,7 @@ Public Class DeviceSettings
         CaptureControl.closeSettings()
     End Sub
 
-    Private Sub TrackBar1_Scroll(sender As Object, e As EventArgs) Handles slideVolume.Scroll
+    Private Sub slideVolume_Scroll(sender As Object, e As EventArgs) Handles slideVolume.Scroll
         CaptureControl.setVolumeMicro(slideVolume.Value)
     End Sub
 
