@@ -389,7 +389,7 @@ Module CaptureControl
 
         settingsWindow.getSelectionedResolution()
 
-        proc.StartInfo.Arguments &= "-s " & Convert.ToInt32(videoResolution.Width).ToString() & "x" & Convert.ToInt32(videoResolution.Height).ToString() & " "
+        proc.StartInfo.Arguments &= "-s " & videoResolution.Width.ToString() & "x" & videoResolution.Height.ToString() & " "
       End If
 
       proc.StartInfo.Arguments &= " " & Chr(34) & localFolder & "\VideoRecord\" & videoName & "-part" & Convert.ToString(videoPart) & extension & Chr(34)
@@ -419,7 +419,7 @@ Module CaptureControl
 
   Public localFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData)
 
-  Dim tmpImgFormat = New String("bmp")
+  Dim tmpImgFormat = "bmp"
 
 
   Sub play()
