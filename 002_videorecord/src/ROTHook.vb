@@ -31,7 +31,6 @@ Public Class ROTHook
                                    ByVal classID As String) As Integer
 
         Dim result As Integer
-        Dim hResult As Integer
 
         Dim pmk As IMoniker
 
@@ -50,9 +49,7 @@ Public Class ROTHook
 
             ' Register returns the registration cookie, not a status; it must be kept and passed
             ' to RemoveFromROT. Keep-alive holds the object until revoked.
-            hResult = pROT.Register(ROTFLAGS_REGISTRATIONKEEPSALIVE, obj, pmk)
-
-            result = hResult
+            result = pROT.Register(ROTFLAGS_REGISTRATIONKEEPSALIVE, obj, pmk)
         Catch e As Exception
             Throw e
         Finally
